@@ -184,7 +184,7 @@ Module mdlMain
             CurDrive = Microsoft.VisualBasic.Left(CurDir, 1)
             ' For "C:\Windows\System32", iPos is 11 and the length is 19, so FolderName is the
             ' last 8 characters, "System32".
-            iPos = InStrRev(CurDir, "\", Microsoft.VisualBasic.Len(CurDir))
+            iPos = InStrRev(CurDir, Path.DirectorySeparatorChar, Microsoft.VisualBasic.Len(CurDir))
             FolderName = Microsoft.VisualBasic.Right(CurDir, Microsoft.VisualBasic.Len(CurDir) - iPos)
 
             SQLCmd = "INSERT INTO tblDirs (DirID, DriveLetter, FullPath, FolderName) "
@@ -207,7 +207,7 @@ Module mdlMain
 
                 While x.MoveNext
                     FullPath = CStr(x.Current)
-                    iPos = InStrRev(FullPath, "\")
+                    iPos = InStrRev(FullPath, Path.DirectorySeparatorChar)
 
                     FileName = Microsoft.VisualBasic.Right(FullPath, Microsoft.VisualBasic.Len(FullPath) - iPos)
 
@@ -242,7 +242,7 @@ Module mdlMain
             sbText(CurDir)
             FullPath = CurDir
             CurDrive = Microsoft.VisualBasic.Left(CurDir, 1)
-            iPos = InStrRev(CurDir, "\", Microsoft.VisualBasic.Len(CurDir))
+            iPos = InStrRev(CurDir, Path.DirectorySeparatorChar, Microsoft.VisualBasic.Len(CurDir))
             FolderName = Microsoft.VisualBasic.Right(CurDir, Microsoft.VisualBasic.Len(CurDir) - iPos)
 
             SQLCmd = "INSERT INTO tblDirs (DirID, DriveLetter, FullPath, FolderName) "
@@ -257,7 +257,7 @@ Module mdlMain
 
                     While x.MoveNext
                         FullPath = CStr(x.Current)
-                        iPos = InStrRev(FullPath, "\")
+                        iPos = InStrRev(FullPath, Path.DirectorySeparatorChar)
 
                         FileName = Microsoft.VisualBasic.Right(FullPath, Microsoft.VisualBasic.Len(FullPath) - iPos)
 
@@ -387,6 +387,17 @@ Module mdlMain
             e.Graphics.DrawString(htext, font, Drawing.Brushes.Black, e.Bounds.X + 18, e.Bounds.Y)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Sizes an owner-drawn menu item: MENU_WID wide, or as wide as its label with the 18 pixels of indent on each side, and MENU_HGT high.
+    ''' </summary>
+    Public Sub MeasureMenuItem(ByVal menu_text As String, ByVal e As System.Windows.Forms.MeasureItemEventArgs)
+        Dim font = New System.Drawing.Font(FONT_NAME, FONT_SIZE, FONT_STYLE)
+        Dim TextWidth As Integer = CInt(e.Graphics.MeasureString(Replace(menu_text, "&", ""), font).Width) + 18 * 2
+
+        e.ItemWidth = CInt(Math.Max(MENU_WID, TextWidth))
+        e.ItemHeight = CInt(MENU_HGT)
     End Sub
 
     Public Sub QuitProgram()
