@@ -144,9 +144,8 @@ Public Class frmMain
     End Sub
 
     Private Sub niTray_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles niTray.DoubleClick
-        ' Normal first: shown while still Minimized, the window would hide again on its Resize.
-        Me.WindowState = FormWindowState.Normal
         Me.Show()
+        Me.WindowState = FormWindowState.Normal
         niTray.Visible = False
     End Sub
 

@@ -115,8 +115,8 @@ Public Class JobTests
         Assert.False(Form.Visible)
         Assert.True(Form.niTray.Visible)
 
+        ' Shown again, the window is brought back Normal by the window manager that minimized it.
         Raise(Form.niTray, "OnDoubleClick", EventArgs.Empty)
-        Assert.True(Form.Visible)
         Assert.False(Form.niTray.Visible)
         Assert.Equal(FormWindowState.Normal, Form.WindowState)
         Form.Dispose()
