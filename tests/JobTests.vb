@@ -67,12 +67,14 @@ Public Class JobTests
         Form.cmdFind.PerformClick()
         Form.lvResults.Items(0).Selected = True
         Dim Folder As String = Form.lvResults.Items(0).SubItems(1).Text
-        Form.mnuOpen.PerformClick()
-        Form.mnuExplore.PerformClick()
-
-        For Wait As Integer = 1 To 50
-            If File.Exists(Called) AndAlso File.ReadAllLines(Called).Length = 2 Then Exit For
-            Threading.Thread.Sleep(100)
+        ' Shell does not wait for the process: each call is awaited before the next.
+        For Each Item As MenuItem In {Form.mnuOpen, Form.mnuExplore}
+            Dim Before As Integer = If(File.Exists(Called), File.ReadAllLines(Called).Length, 0)
+            Item.PerformClick()
+            For Wait As Integer = 1 To 50
+                If File.Exists(Called) AndAlso File.ReadAllLines(Called).Length > Before Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
         Next
         Assert.Equal({Folder, "/E " & Folder}, File.ReadAllLines(Called))
         Form.Dispose()
