@@ -107,11 +107,7 @@ Public Class frmMain
         sbText(Results.NumResults & " found")
     End Sub
 
-    Private Sub lvResults_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvResults.DoubleClick
-        OpenResult(LaunchMethodType.Method_MyComputer)
-    End Sub
-
-    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
+    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click, lvResults.DoubleClick
         OpenResult(LaunchMethodType.Method_MyComputer)
     End Sub
 
