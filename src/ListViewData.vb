@@ -123,10 +123,11 @@ Public Class ListViewData
             If CheckTime Then
                 CurrentTime = Now
                 ' DateDiff counts whole-second boundaries. With TimeOutValue 5, Complete is
-                ' cleared once 6 boundaries have passed.
+                ' cleared and the fill stops once 6 boundaries have passed.
                 If VB.DateDiff(DateInterval.Second, StartTime, CurrentTime) > TimeOutValue Then
                     'We timed out: over timeoutvalue
                     FillResults.Complete = False
+                    Exit Do
                 End If
             End If
         Loop

@@ -59,7 +59,7 @@ Module mdlMain
         Mode_GetFiles = 3
     End Enum
 
-    Declare Function GetVolumeSerialNumber Lib "kernel32" Alias "GetVolumeInformationA" (ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As Long, ByVal nVolumeNameSize As Long, ByVal lpVolumeSerialNumber As Long, ByVal lpMaximumComponentLength As Long, ByVal lpFileSystemFlags As Long, ByVal lpFileSystemNameBuffer As Long, ByVal nFileSystemNameSize As Long) As Long
+    Declare Function GetVolumeSerialNumber Lib "kernel32" Alias "GetVolumeInformationA" (ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As Long, ByVal nVolumeNameSize As Long, ByRef lpVolumeSerialNumber As Long, ByVal lpMaximumComponentLength As Long, ByVal lpFileSystemFlags As Long, ByVal lpFileSystemNameBuffer As Long, ByVal nFileSystemNameSize As Long) As Long
 
     Public Function GetDriveType(ByVal strDrive As String) As DriveType
         ' Bind to the specified drive.
@@ -201,29 +201,29 @@ Module mdlMain
                 Try
                     FileNames = Directory.GetFiles(FullPath)
                     x = FileNames.GetEnumerator
+
+                    While x.MoveNext
+                        FullPath = CStr(x.Current)
+                        iPos = InStrRev(FullPath, Path.DirectorySeparatorChar)
+
+                        FileName = Microsoft.VisualBasic.Right(FullPath, Microsoft.VisualBasic.Len(FullPath) - iPos)
+
+                        ' Apostrophes are doubled for the SQL literal before the extension is cut out.
+                        ' An extension is therefore quoted the same way.
+                        FileName = Replace(FileName, "'", "''")
+                        ' For "report.txt", iPos is 7 and the length is 10, which gives "txt". A name
+                        ' with no dot gives iPos 0, so the whole name is stored as the extension.
+                        iPos = InStrRev(FileName, ".", Microsoft.VisualBasic.Len(FileName))
+                        FileExt = Microsoft.VisualBasic.Right(FileName, Microsoft.VisualBasic.Len(FileName) - iPos)
+
+                        SQLCmd = "INSERT INTO tblFiles (DirID, Filename, FileExt) "
+                        SQLCmd = SQLCmd & "Values (" & iCount & ", '" & FileName & "', '" & FileExt & "')"
+                        oCmd.CommandText = SQLCmd
+                        oCmd.ExecuteNonQuery()
+                    End While
                 Catch ex As Exception
                     Console.WriteLine("Error: " & ex.ToString)
                 End Try
-
-                While x.MoveNext
-                    FullPath = CStr(x.Current)
-                    iPos = InStrRev(FullPath, Path.DirectorySeparatorChar)
-
-                    FileName = Microsoft.VisualBasic.Right(FullPath, Microsoft.VisualBasic.Len(FullPath) - iPos)
-
-                    ' Apostrophes are doubled for the SQL literal before the extension is cut out.
-                    ' An extension is therefore quoted the same way.
-                    FileName = Replace(FileName, "'", "''")
-                    ' For "report.txt", iPos is 7 and the length is 10, which gives "txt". A name
-                    ' with no dot gives iPos 0, so the whole name is stored as the extension.
-                    iPos = InStrRev(FileName, ".", Microsoft.VisualBasic.Len(FileName))
-                    FileExt = Microsoft.VisualBasic.Right(FileName, Microsoft.VisualBasic.Len(FileName) - iPos)
-
-                    SQLCmd = "INSERT INTO tblFiles (DirID, Filename, FileExt) "
-                    SQLCmd = SQLCmd & "Values (" & iCount & ", '" & FileName & "', '" & FileExt & "')"
-                    oCmd.CommandText = SQLCmd
-                    oCmd.ExecuteNonQuery()
-                End While
             End If
         End If
 
@@ -386,6 +386,7 @@ Module mdlMain
             e.Graphics.FillRectangle(bg_brush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
             e.Graphics.DrawString(htext, font, Drawing.Brushes.Black, e.Bounds.X + 18, e.Bounds.Y)
         End If
+        font.Dispose()
 
     End Sub
 
@@ -398,6 +399,7 @@ Module mdlMain
 
         e.ItemWidth = CInt(Math.Max(MENU_WID, TextWidth))
         e.ItemHeight = CInt(MENU_HGT)
+        font.Dispose()
     End Sub
 
     Public Sub QuitProgram()

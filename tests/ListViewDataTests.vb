@@ -33,4 +33,20 @@ Public Class ListViewDataTests
         Assert.False(ListViewData.DenySort)
     End Sub
 
+    <Fact>
+    Sub FillListViewStopsAtTheTimeOut()
+        Dim Form As frmMain = Index(MakeTree(), MakeTree())
+        Dim Conn As New OleDbConnection(mdbConnString)
+        Conn.Open()
+        ' A large result set: 1,000 rows, which take longer than the one second allowed to load.
+        Dim Reader As OleDbDataReader = New OleDbCommand("WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 1000) SELECT 'row ' || i FROM n", Conn).ExecuteReader()
+        Dim Colors As ListViewData.LV_FillStyles_Colors
+
+        Dim Results = New ListViewData().FillListView(Form.lvResults, Reader, ListViewData.LV_FillStyle.FillStyle_Solid, Colors, False, False, 1)
+        Conn.Close()
+
+        Assert.False(Results.Complete)
+        Assert.True(Results.NumResults < 1000)
+    End Sub
+
 End Class
