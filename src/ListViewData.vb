@@ -87,7 +87,7 @@ Public Class ListViewData
             If myData.IsDBNull(0) Then
                 strData = ""
             Else
-                strData = CStr(myData.GetString(0).ToString)
+                strData = myData.GetString(0)
             End If
 
             lv.Text = strData

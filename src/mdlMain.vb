@@ -72,7 +72,7 @@ Module mdlMain
     <STAThread()> Public Sub Main()
 
         ' The database lives next to the executable.
-        DataFilename = Application.StartupPath.ToString() & "\Data.mdb"
+        DataFilename = Application.StartupPath & "\Data.mdb"
 
         mdbConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataFilename & ";User ID=Admin;Password="
 
@@ -151,7 +151,7 @@ Module mdlMain
             iCount = 0
 
             Try
-                FileCopy(Application.StartupPath.ToString & "\Empty.mdb", DataTempFilename)
+                FileCopy(Application.StartupPath & "\Empty.mdb", DataTempFilename)
             Catch ex As Exception
                 MsgBox("Could not copy data file", MsgBoxStyle.Critical)
                 Return 0
@@ -188,7 +188,7 @@ Module mdlMain
             FolderName = Microsoft.VisualBasic.Right(CurDir, Microsoft.VisualBasic.Len(CurDir) - iPos)
 
             SQLCmd = "INSERT INTO tblDirs (DirID, DriveLetter, FullPath, FolderName) "
-            SQLCmd = SQLCmd & "Values (" & CType(iCount, String) & ", '" & CurDrive & "', '" & Replace(FullPath, "'", "''") & "', '" & Replace(FolderName, "'", "''") & "')"
+            SQLCmd = SQLCmd & "Values (" & iCount & ", '" & CurDrive & "', '" & Replace(FullPath, "'", "''") & "', '" & Replace(FolderName, "'", "''") & "')"
 
             Try
                 oCmd.CommandText = SQLCmd
@@ -246,7 +246,7 @@ Module mdlMain
             FolderName = Microsoft.VisualBasic.Right(CurDir, Microsoft.VisualBasic.Len(CurDir) - iPos)
 
             SQLCmd = "INSERT INTO tblDirs (DirID, DriveLetter, FullPath, FolderName) "
-            SQLCmd = SQLCmd & "Values (" & CType(iCount, String) & ", '" & CurDrive & "', '" & Replace(FullPath, "'", "''") & "', '" & Replace(FolderName, "'", "''") & "')"
+            SQLCmd = SQLCmd & "Values (" & iCount & ", '" & CurDrive & "', '" & Replace(FullPath, "'", "''") & "', '" & Replace(FolderName, "'", "''") & "')"
             oCmd.CommandText = SQLCmd
             oCmd.ExecuteNonQuery()
 
