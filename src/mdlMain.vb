@@ -138,7 +138,7 @@ Module mdlMain
     ''' </summary>
     Public Function GetAllDirs(ByVal GM As GetMode, ByVal RootDrivePath As String, ByVal OverwriteData As Boolean) As Integer
         Dim dirArray() As String, iPos As Integer
-        Dim x As IEnumerator, y As IEnumerator
+        Dim FileEnum As IEnumerator, DirEnum As IEnumerator
         Dim CurDir As String, CurDrive As String, FileNames() As String
         Dim FullPath As String, FolderName As String, FileExt As String, FileName As String
         Dim SQLCmd As String
@@ -166,7 +166,7 @@ Module mdlMain
 
         Try
             dirArray = Directory.GetDirectories(RootDrivePath)
-            y = dirArray.GetEnumerator
+            DirEnum = dirArray.GetEnumerator
 
         Catch ex As Exception
             Console.WriteLine("Error: " & ex.ToString)
@@ -200,10 +200,10 @@ Module mdlMain
             If GM = GetMode.Mode_GetFiles Then
                 Try
                     FileNames = Directory.GetFiles(FullPath)
-                    x = FileNames.GetEnumerator
+                    FileEnum = FileNames.GetEnumerator
 
-                    While x.MoveNext
-                        FullPath = CStr(x.Current)
+                    While FileEnum.MoveNext
+                        FullPath = CStr(FileEnum.Current)
                         iPos = InStrRev(FullPath, Path.DirectorySeparatorChar)
 
                         FileName = Microsoft.VisualBasic.Right(FullPath, Microsoft.VisualBasic.Len(FullPath) - iPos)
@@ -234,11 +234,11 @@ Module mdlMain
             Application.DoEvents()
         End If
 
-        While y.MoveNext
+        While DirEnum.MoveNext
             ' Each subfolder takes the next DirID before its row and files are written. Its
             ' children then continue the numbering inside the recursive call.
             iCount = iCount + 1
-            CurDir = CStr(y.Current)
+            CurDir = CStr(DirEnum.Current)
             sbText(CurDir)
             FullPath = CurDir
             CurDrive = Microsoft.VisualBasic.Left(CurDir, 1)
@@ -253,10 +253,10 @@ Module mdlMain
             If GM = GetMode.Mode_GetFiles Then
                 Try
                     FileNames = Directory.GetFiles(FullPath)
-                    x = FileNames.GetEnumerator
+                    FileEnum = FileNames.GetEnumerator
 
-                    While x.MoveNext
-                        FullPath = CStr(x.Current)
+                    While FileEnum.MoveNext
+                        FullPath = CStr(FileEnum.Current)
                         iPos = InStrRev(FullPath, Path.DirectorySeparatorChar)
 
                         FileName = Microsoft.VisualBasic.Right(FullPath, Microsoft.VisualBasic.Len(FullPath) - iPos)
